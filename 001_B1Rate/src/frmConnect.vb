@@ -532,7 +532,7 @@ Public Class FrmConnect
                     Dim dt As DateTime = dtpTask.Value
                     Dim sTime As String = dt.ToString("HH:mm")
 
-                    Dim classicArgs = "/" & TaskArgs & " /TN ""B1+ Rate update Task"" /SC " & uom & " /mo " & txtTimeSpan.Text & " /TR ""\""" & locB1RateCmd & """"" /RU " & QuoteArg(frmLogin.UserName) & " /RP " & QuoteArg(frmLogin.Pwd) & " /ST " & sTime & " /RL HIGHEST"
+                    Dim classicArgs = "/" & TaskArgs & " /TN ""B1+ Rate update Task"" /SC " & uom & " /mo " & txtTimeSpan.Text & " /TR ""\""" & locB1RateCmd & "\"""" /RU " & QuoteArg(frmLogin.UserName) & " /RP " & QuoteArg(frmLogin.Pwd) & " /ST " & sTime & " /RL HIGHEST"
                     Dim retuls As Boolean = CmdLineScedTask(classicArgs, errors)
                     If retuls Then
                         MsgBox("Task created successfully, your setting are now ok" & vbNewLine & "you have finished the installation process and you can now close this form", vbInformation)

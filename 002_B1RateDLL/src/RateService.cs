@@ -220,7 +220,7 @@ namespace B1_RateDLL
                                 var colUpper = col.ToUpper();
                                 if (Operators.CompareString(colUpper, "Password".ToUpper(), false) == 0 | Operators.CompareString(colUpper, "DbPassword".ToUpper(), false) == 0)
                                 {
-                                    value = Simple3Des.Decrypt(CurValue[colCount], "DECRYPTION_KEY_PLACEHOLDER");
+                                    value = Simple3Des.Decrypt(CurValue[colCount], "<encryption-key>");
                                 }
                                 else if (Operators.CompareString(colUpper, "UseTrusted".ToUpper(), false) == 0)
                                 {

@@ -1,0 +1,13 @@
+Public Class DialogResult
+    'Shows the log of a test run, given through Text.
+
+    Private Sub DialogResult_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        txtLog.Text = Me.Text
+        Me.Text = "Test rate update log"
+    End Sub
+
+    Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
+        Me.Close()
+    End Sub
+
+End Class
