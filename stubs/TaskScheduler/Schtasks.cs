@@ -30,7 +30,7 @@ namespace Microsoft.Win32.TaskScheduler
             }
             else if (options.ContainsKey("/CREATE"))
             {
-                string[] missing = new[] { "/TN", "/SC", "/MO", "/TR", "/RU", "/RP", "/ST" }.Where(s => string.IsNullOrEmpty(options.ContainsKey(s) ? options[s] : null)).ToArray();
+                string[] missing = new[] { "/TN", "/SC", "/MO", "/TR", "/RU", "/RP", "/ST" }.Where(s => !options.TryGetValue(s, out string value) || value.Length == 0).ToArray();
                 if (missing.Length > 0)
                     return Fail("Missing " + string.Join(" ", missing) + ".");
                 string schedule = options["/SC"].ToUpperInvariant();
