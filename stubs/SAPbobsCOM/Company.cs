@@ -13,6 +13,7 @@ namespace SAPbobsCOM
         internal static readonly string Folder = Path.GetDirectoryName(typeof(Company).Assembly.Location);
         private readonly List<string> pendingRates = new List<string>();
         private string lastError = string.Empty;
+        private XElement data;
 
         public string Server { get; set; }
         public bool UseTrusted { get; set; }
@@ -24,7 +25,6 @@ namespace SAPbobsCOM
         public string Password { get; set; }
         public string CompanyName { get; private set; }
         public bool InTransaction { get; private set; }
-        internal XElement Data { get; private set; }
 
         private XElement FindServer()
         {
@@ -54,7 +54,7 @@ namespace SAPbobsCOM
                 lastError = "Wrong user name or password";
             else
             {
-                Data = company;
+                data = company;
                 CompanyName = (string)company.Attribute("CompanyName");
                 lastError = string.Empty;
                 return 0;
@@ -64,7 +64,7 @@ namespace SAPbobsCOM
 
         public void Disconnect()
         {
-            Data = null;
+            data = null;
             InTransaction = false;
             pendingRates.Clear();
         }
@@ -76,9 +76,9 @@ namespace SAPbobsCOM
 
         internal XElement ConnectedData()
         {
-            if (Data == null)
+            if (data == null)
                 throw new InvalidOperationException("Not connected to a company");
-            return Data;
+            return data;
         }
 
         public object GetBusinessObject(BoObjectTypes type)

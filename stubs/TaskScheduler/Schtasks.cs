@@ -22,7 +22,8 @@ namespace Microsoft.Win32.TaskScheduler
             List<string[]> tasks = TaskService.ReadTasks();
             options.TryGetValue("/TN", out string taskName);
             string[] existing = tasks.FirstOrDefault(t => t[0] == taskName);
-            if (options.ContainsKey("/DELETE"))
+            bool delete = options.ContainsKey("/DELETE");
+            if (delete)
             {
                 if (existing == null)
                     return Fail("The specified task name \"" + taskName + "\" does not exist in the system.");
@@ -38,14 +39,13 @@ namespace Microsoft.Win32.TaskScheduler
                     return Fail("Invalid value for /SC: " + options["/SC"] + ".");
                 if (!int.TryParse(options["/MO"], out int modifier) || modifier < 1 || !TimeSpan.TryParseExact(options["/ST"], @"hh\:mm", null, out _))
                     return Fail("Invalid value for /MO or /ST.");
-                if (existing != null)
-                    tasks.Remove(existing);
+                tasks.Remove(existing);
                 tasks.Add(new[] { taskName, schedule, modifier.ToString(), options["/TR"], options["/RU"], options["/ST"] });
             }
             else
                 return Fail("Invalid syntax. Use /Create or /Delete.");
             File.WriteAllLines(TaskService.StoreFile, tasks.Select(t => string.Join("\t", t)));
-            Console.WriteLine("SUCCESS: The scheduled task \"" + taskName + "\" has been " + (options.ContainsKey("/DELETE") ? "deleted." : "created."));
+            Console.WriteLine("SUCCESS: The scheduled task \"" + taskName + "\" has been " + (delete ? "deleted." : "created."));
             return 0;
         }
 
