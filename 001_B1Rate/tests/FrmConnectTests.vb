@@ -30,6 +30,12 @@ Public Class FrmConnectTests
         Application.DoEvents()
     End Sub
 
+    Private Sub WriteSettings()
+        File.WriteAllLines(Path.Combine(Folder, "Connections.csv"), {Header,
+            "SBODEMODE,localhost,False,sa," & RateBL.Simple3Des.Encrypt("sapass", FormKey) & ",15,manager," & RateBL.Simple3Des.Encrypt("1234", FormKey)})
+        File.WriteAllText(Path.Combine(Folder, "lic.txt"), "AAAA-BBBB-CCCC")
+    End Sub
+
     Private Sub ShowCompanies()
         Open()
         Frm.txtserver.Text = "localhost"
@@ -39,15 +45,17 @@ Public Class FrmConnectTests
         Frm.BtnScan.PerformClick()
     End Sub
 
-    'Runs action and closes each message box it opens; gives their texts.
+    'Runs action and answers No to each message box it opens; gives their texts (the log dialog's: its log; another form's: its title).
     Private Function MessagesOf(action As Action) As List(Of String)
         Dim messages As New List(Of String)
         Using timer As New Timer With {.Interval = 300}
             AddHandler timer.Tick,
                 Sub()
                     For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot Frm).ToList()
-                        messages.Add(CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box)))
-                        box.Close()
+                        Dim log = TryCast(box, DialogResult)
+                        Dim text = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                        messages.Add(If(log IsNot Nothing, log.txtLog.Text, If(text Is Nothing, box.Text, CStr(text.GetValue(box)))))
+                        box.DialogResult = System.Windows.Forms.DialogResult.No
                     Next
                 End Sub
             timer.Start()
@@ -62,9 +70,7 @@ Public Class FrmConnectTests
 
     <Fact>
     Public Sub ReopeningShowsTheSavedSettings()
-        File.WriteAllLines(Path.Combine(Folder, "Connections.csv"), {Header,
-            "SBODEMODE,localhost,False,sa," & RateBL.Simple3Des.Encrypt("sapass", FormKey) & ",15,manager," & RateBL.Simple3Des.Encrypt("1234", FormKey)})
-        File.WriteAllText(Path.Combine(Folder, "lic.txt"), "AAAA-BBBB-CCCC")
+        WriteSettings()
         Open()
         Assert.Equal("localhost", Frm.txtserver.Text)
         Assert.Equal("MSSQL2019", Frm.CmbServerType.SelectedItem)
@@ -101,20 +107,43 @@ Public Class FrmConnectTests
         Dim schtasks = Process.Start(New ProcessStartInfo("mono", "SCHTASKS.exe /Create /TN ""B1+ Rate update Task"" /SC MINUTE /mo 15 /TR ""\""" & Folder & "\B1RateCmd.exe\"""" /RU ""me"" /RP ""pwd"" /ST 06:45") With {.WorkingDirectory = Folder, .UseShellExecute = False})
         schtasks.WaitForExit()
         Open()
+        Assert.Equal({"MSSQL2005", "MSSQL2008", "MSSQL2012", "MSSQL2014", "HANADB", "MSSQL2016", "MSSQL2017", "MSSQL2019", "MSSQL2022"}, Frm.CmbServerType.Items.Cast(Of String)())
         Assert.Equal("Minutes", Frm.cbUOMts.SelectedItem)
         Assert.Equal("15", Frm.txtTimeSpan.Text)
         Assert.Equal("06:45", Frm.dtpTask.Value.ToString("HH:mm"))
     End Sub
 
     <Fact>
-    Public Sub LicenceCheckStopsSave()
+    Public Sub LicenceCheckStopsVerifySaveAndCreateTask()
         ShowCompanies()
         Frm.BtnSelectAll.PerformClick()
-        Frm.txtLicKey.Text = ""
-        Assert.Equal({"Please enter a valid licenses key"}, MessagesOf(AddressOf Frm.btnSave.PerformClick))
-        Frm.txtLicKey.Text = "AAAA-BBBB-CCCC"
-        Assert.Equal({"Please enter a valid licenses key"}, MessagesOf(AddressOf Frm.btnSave.PerformClick))
+        For Each key As String In {"", "AAAA-BBBB-CCCC"}
+            Frm.txtLicKey.Text = key
+            For Each button As Button In {Frm.BtnTestConnections, Frm.btnSave, Frm.btnCreateScedTask}
+                Assert.Equal({"Please enter a valid licenses key"}, MessagesOf(AddressOf button.PerformClick))
+            Next
+        Next
+        Assert.Equal(New Object() {Nothing, Nothing}, Column(7))
         Assert.Equal({Header}, File.ReadAllLines(Path.Combine(Folder, "Connections.csv")))
+        Assert.False(File.Exists(Path.Combine(Folder, "Tasks.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub TestRateUpdateShowsTheRunsLog()
+        WriteSettings()
+        Open()
+        Dim log As String = MessagesOf(AddressOf Frm.btnTest.PerformClick).Single()
+        Assert.Equal(B1_RateDLL.RateService.UIlog, log)
+        Assert.StartsWith("Started running test mode", log)
+        Assert.Contains("all updates are rolled back since it is a test mode", log)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingAfterAChangeAsksFirst()
+        Open()
+        Frm.txtserver.Text = "localhost"
+        Assert.Equal({"Form data has been modified and no save was done, would you like to close it anyway?"}, MessagesOf(AddressOf Frm.Close))
+        Assert.True(Frm.Visible)
     End Sub
 
 End Class
