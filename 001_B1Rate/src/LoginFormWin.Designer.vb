@@ -41,6 +41,7 @@ Partial Class LoginFormWin
         '
         'OK
         '
+        Me.OK.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.OK.Location = New System.Drawing.Point(116, 127)
         Me.OK.Name = "OK"
         Me.OK.Size = New System.Drawing.Size(75, 23)

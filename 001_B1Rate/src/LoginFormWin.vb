@@ -13,14 +13,4 @@ Public Class LoginFormWin
         End Get
     End Property
 
-    Private Sub OK_Click(sender As Object, e As EventArgs) Handles OK.Click
-        Me.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.Close()
-    End Sub
-
-    Private Sub Cancel_Click(sender As Object, e As EventArgs) Handles Cancel.Click
-        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.Close()
-    End Sub
-
 End Class
