@@ -64,6 +64,7 @@ Public Class FrmConnect
                 If lineCounter = 1 Then 'Read the headers
                     If currentRow(0).ToUpper <> ("CompanyDB").ToUpper Then
                         MsgBox("Invalid connection file", vbCritical)
+                        parser.Close()
                         Exit Sub
                     End If
                 ElseIf lineCounter >= 2 Then
@@ -128,12 +129,12 @@ Public Class FrmConnect
                 Dim myTask = ts.GetTask("\B1+ Rate update Task")
                 If myTask IsNot Nothing Then
                     Dim ts1 As TimeSpan = myTask.Definition.Triggers(0).Repetition.Interval
-                    If ts1.Hours > 0 Then
+                    If ts1.TotalHours >= 1 AndAlso ts1.Minutes = 0 Then
                         cbUOMts.SelectedItem = "Hours"
-                        txtTimeSpan.Text = ts1.Hours
-                    ElseIf ts1.Minutes > 0 Then
+                        txtTimeSpan.Text = ts1.TotalHours
+                    ElseIf ts1.TotalMinutes > 0 Then
                         cbUOMts.SelectedItem = "Minutes"
-                        txtTimeSpan.Text = ts1.Minutes
+                        txtTimeSpan.Text = ts1.TotalMinutes
                     End If
                     dtpTask.Value = myTask.Definition.Triggers(0).StartBoundary
                 End If
@@ -291,6 +292,7 @@ Public Class FrmConnect
 
             If licCounter = 0 Then MsgBox("No companies were selected for sync", vbCritical)
         Catch ex As Exception
+            MsgBox(ex.Message, vbCritical)
 
         Finally
             ts1.Visible = False
@@ -464,6 +466,7 @@ Public Class FrmConnect
             uilogfrm = Nothing
 
         Catch ex As Exception
+            MsgBox(ex.Message, vbCritical)
 
         Finally
             Me.Cursor = Cursors.Default
@@ -494,58 +497,55 @@ Public Class FrmConnect
         End If
 
         Try
-            If Not ChkTrusted.Checked Then
+            Dim frmLogin As LoginFormWin = New LoginFormWin
+            If frmLogin.ShowDialog = System.Windows.Forms.DialogResult.OK Then
 
-                Dim frmLogin As LoginFormWin = New LoginFormWin
-                If frmLogin.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-
-                    Dim TaskArgs As String = "Create"
-                    Dim exeTaskExist As Boolean
-                    Dim uom As String
-                    Using ts As New TaskService
-                        Dim myTask = ts.GetTask("\B1+ Rate update Task")
-                        If myTask Is Nothing Then 'the task doesn't exist
-                            exeTaskExist = False
-
-                        Else
-                            exeTaskExist = True
-                        End If
-                    End Using
-
-
-                    If cbUOMts.SelectedItem = "Hours" Then
-                        uom = "HOURLY"
-                    ElseIf cbUOMts.SelectedItem = "Minutes" Then
-                        uom = "MINUTE"
-                    End If
-
-                    Dim locB1RateCmd As String = My.Application.Info.DirectoryPath & "\B1RateCmd.exe"
-                    Dim errors As String = String.Empty
-                    If exeTaskExist Then 'the task exists delete it
-
-                        If Not CmdLineScedTask("/delete /TN ""B1+ Rate update Task"" /f", errors) Then
-                            MsgBox("Failed to create task" & vbNewLine & errors, vbCritical)
-                            Exit Sub
-                        End If
-                    End If
-
-                    Dim dt As DateTime = dtpTask.Value
-                    Dim sTime As String = dt.ToString("HH:mm")
-
-                    Dim classicArgs = "/" & TaskArgs & " /TN ""B1+ Rate update Task"" /SC " & uom & " /mo " & txtTimeSpan.Text & " /TR ""\""" & locB1RateCmd & "\"""" /RU " & QuoteArg(frmLogin.UserName) & " /RP " & QuoteArg(frmLogin.Pwd) & " /ST " & sTime & " /RL HIGHEST"
-                    Dim retuls As Boolean = CmdLineScedTask(classicArgs, errors)
-                    If retuls Then
-                        MsgBox("Task created successfully, your setting are now ok" & vbNewLine & "you have finished the installation process and you can now close this form", vbInformation)
-
-                        Using ts As New TaskService
-                            Dim myTask = ts.GetTask("\B1+ Rate update Task")
-                            myTask.Run()
-                        End Using
+                Dim TaskArgs As String = "Create"
+                Dim exeTaskExist As Boolean
+                Dim uom As String
+                Using ts As New TaskService
+                    Dim myTask = ts.GetTask("\B1+ Rate update Task")
+                    If myTask Is Nothing Then 'the task doesn't exist
+                        exeTaskExist = False
 
                     Else
-                        MsgBox("Failed to create task" & vbNewLine & errors, vbCritical)
-
+                        exeTaskExist = True
                     End If
+                End Using
+
+
+                If cbUOMts.SelectedItem = "Hours" Then
+                    uom = "HOURLY"
+                ElseIf cbUOMts.SelectedItem = "Minutes" Then
+                    uom = "MINUTE"
+                End If
+
+                Dim locB1RateCmd As String = My.Application.Info.DirectoryPath & "\B1RateCmd.exe"
+                Dim errors As String = String.Empty
+                If exeTaskExist Then 'the task exists delete it
+
+                    If Not CmdLineScedTask("/delete /TN ""B1+ Rate update Task"" /f", errors) Then
+                        MsgBox("Failed to create task" & vbNewLine & errors, vbCritical)
+                        Exit Sub
+                    End If
+                End If
+
+                Dim dt As DateTime = dtpTask.Value
+                Dim sTime As String = dt.ToString("HH:mm")
+
+                Dim classicArgs = "/" & TaskArgs & " /TN ""B1+ Rate update Task"" /SC " & uom & " /mo " & txtTimeSpan.Text & " /TR ""\""" & locB1RateCmd & "\"""" /RU " & QuoteArg(frmLogin.UserName) & " /RP " & QuoteArg(frmLogin.Pwd) & " /ST " & sTime & " /RL HIGHEST"
+                Dim retuls As Boolean = CmdLineScedTask(classicArgs, errors)
+                If retuls Then
+                    MsgBox("Task created successfully, your setting are now ok" & vbNewLine & "you have finished the installation process and you can now close this form", vbInformation)
+
+                    Using ts As New TaskService
+                        Dim myTask = ts.GetTask("\B1+ Rate update Task")
+                        myTask.Run()
+                    End Using
+
+                Else
+                    MsgBox("Failed to create task" & vbNewLine & errors, vbCritical)
+
                 End If
             End If
 
@@ -593,6 +593,7 @@ Public Class FrmConnect
 
         End While
         errors = p.StandardError.ReadToEnd()
+        p.Close()
 
 
         Return String.IsNullOrEmpty(errors)

@@ -144,6 +144,7 @@ namespace B1_RateDLL
         }
         public static void ExecuteMultiBanks(bool withRollback = false)
         {
+            Microsoft.VisualBasic.FileIO.TextFieldParser parser = null;
             try
             {
                 Directory.SetCurrentDirectory(System.IO.Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location));
@@ -178,7 +179,7 @@ namespace B1_RateDLL
                     Logger.Write("Cant locate " + CnsFilename);
                     return;
                 }
-                Microsoft.VisualBasic.FileIO.TextFieldParser parser = new Microsoft.VisualBasic.FileIO.TextFieldParser(CnsFilename, System.Text.Encoding.GetEncoding(1255));
+                parser = new Microsoft.VisualBasic.FileIO.TextFieldParser(CnsFilename, System.Text.Encoding.GetEncoding(1255));
                 parser.TextFieldType = Microsoft.VisualBasic.FileIO.FieldType.Delimited;
                 parser.SetDelimiters(new string[] { "," });
                 int CurLine = 1;
@@ -281,55 +282,63 @@ namespace B1_RateDLL
                             CurrentRunLog += "Connected To Company " + Cmp.CompanyDB + "\r\n";
                             var CurCurrency = new Hashtable();
                             int curCounter = 0;
-                            SAPbobsCOM.Recordset RS = (SAPbobsCOM.Recordset)Cmp.GetBusinessObject(SAPbobsCOM.BoObjectTypes.BoRecordset);
-                            string SQL;
-                            if (Cmp.DbServerType == SAPbobsCOM.BoDataServerTypes.dst_HANADB)
+                            try
                             {
-                                SQL = "Select ifnull(\"ISOCurrCod\",''),\"CurrCode\" from OCRN where \"CurrCode\"=(select \"MainCurncy\" from OADM)";
-                            }
-                            else
-                            {
-                                
-                                SQL = "Select isnull(ISOCurrCod,''),CurrCode from OCRN where CurrCode=(select MainCurncy from OADM)";
-                            }
-                            RS.DoQuery(SQL);
-                            string LocalCurrency = Conversions.ToString(RS.Fields.Item(0).Value);
-                            if (string.IsNullOrEmpty(LocalCurrency))
-                                throw new Exception("Please define ISO Code for LC");
-                            if (BankFilesHash.Count == 0)
-                            {
-                                BankFilesHash.Add("BOI", GetBankFile(LocalCurrency, runDt, "BOI"));
-                                BankFilesHash.Add("ECB", GetBankFile(LocalCurrency, runDt, "ECB"));
-
-                            }
-
-                            var localBankDoc = default(XDocument);
-                            localBankDoc = (XDocument)BankFilesHash[LocalCurrency];
-
-                            var Direct = Cmp.GetCompanyService().GetAdminInfo().DirectIndirectRate;
-                            if (Cmp.DbServerType == SAPbobsCOM.BoDataServerTypes.dst_HANADB)
-                            {
-                                SQL = "Select ifnull(\"ISOCurrCod\",''),\"CurrCode\" from OCRN where \"CurrCode\"<>(select \"MainCurncy\" from OADM)";
-                            }
-                            else
-                            {
-                                
-                                SQL = "Select isnull(ISOCurrCod,''),CurrCode from OCRN where CurrCode<>(select MainCurncy from OADM)";
-                            }
-                            RS.DoQuery(SQL);
-                            while (!RS.EoF)
-                            {
-                                if (string.IsNullOrEmpty(Conversions.ToString(RS.Fields.Item(0).Value)))
-                                    Logger.Write(Conversions.ToString(Operators.ConcatenateObject(Cmp.CompanyName + " Please define ISO Currency Code for ", RS.Fields.Item(1).Value)));
+                                SAPbobsCOM.Recordset RS = (SAPbobsCOM.Recordset)Cmp.GetBusinessObject(SAPbobsCOM.BoObjectTypes.BoRecordset);
+                                string SQL;
+                                if (Cmp.DbServerType == SAPbobsCOM.BoDataServerTypes.dst_HANADB)
+                                {
+                                    SQL = "Select ifnull(\"ISOCurrCod\",''),\"CurrCode\" from OCRN where \"CurrCode\"=(select \"MainCurncy\" from OADM)";
+                                }
                                 else
                                 {
-                                    CurCurrency.Add(Operators.ConcatenateObject(Conversions.ToString(curCounter) + "_", RS.Fields.Item(0).Value), RS.Fields.Item(1).Value);
+                                
+                                    SQL = "Select isnull(ISOCurrCod,''),CurrCode from OCRN where CurrCode=(select MainCurncy from OADM)";
                                 }
-                                RS.MoveNext();
-                                curCounter += 1;
+                                RS.DoQuery(SQL);
+                                string LocalCurrency = Conversions.ToString(RS.Fields.Item(0).Value);
+                                if (string.IsNullOrEmpty(LocalCurrency))
+                                    throw new Exception("Please define ISO Code for LC");
+                                if (BankFilesHash.Count == 0)
+                                {
+                                    BankFilesHash.Add("BOI", GetBankFile(LocalCurrency, runDt, "BOI"));
+                                    BankFilesHash.Add("ECB", GetBankFile(LocalCurrency, runDt, "ECB"));
+
+                                }
+
+                                var localBankDoc = default(XDocument);
+                                localBankDoc = (XDocument)BankFilesHash[LocalCurrency];
+
+                                var Direct = Cmp.GetCompanyService().GetAdminInfo().DirectIndirectRate;
+                                if (Cmp.DbServerType == SAPbobsCOM.BoDataServerTypes.dst_HANADB)
+                                {
+                                    SQL = "Select ifnull(\"ISOCurrCod\",''),\"CurrCode\" from OCRN where \"CurrCode\"<>(select \"MainCurncy\" from OADM)";
+                                }
+                                else
+                                {
+                                
+                                    SQL = "Select isnull(ISOCurrCod,''),CurrCode from OCRN where CurrCode<>(select MainCurncy from OADM)";
+                                }
+                                RS.DoQuery(SQL);
+                                while (!RS.EoF)
+                                {
+                                    if (string.IsNullOrEmpty(Conversions.ToString(RS.Fields.Item(0).Value)))
+                                        Logger.Write(Conversions.ToString(Operators.ConcatenateObject(Cmp.CompanyName + " Please define ISO Currency Code for ", RS.Fields.Item(1).Value)));
+                                    else
+                                    {
+                                        CurCurrency.Add(Operators.ConcatenateObject(Conversions.ToString(curCounter) + "_", RS.Fields.Item(0).Value), RS.Fields.Item(1).Value);
+                                    }
+                                    RS.MoveNext();
+                                    curCounter += 1;
+                                }
+                                RS = null;
+                                UpdateRates(Cmp, LocalCurrency, BankFilesHash, CurCurrency, runDt, Direct);
                             }
-                            RS = null;
-                            UpdateRates(Cmp, LocalCurrency, BankFilesHash, CurCurrency, runDt, Direct);
+                            catch (Exception ex)
+                            {
+                                CurrentRunLog += (ex.Message + ex.StackTrace) + "\r\n";
+                                Logger.Write(ex.Message + ex.StackTrace);
+                            }
                             if (withRollback && Cmp.InTransaction) Cmp.EndTransaction(SAPbobsCOM.BoWfTransOpt.wf_RollBack);
                             Cmp.Disconnect();
                             Cmp = null;
@@ -347,9 +356,6 @@ namespace B1_RateDLL
                     CurLine += 1;
 
                 }
-                if (parser != null)
-                    parser.Close();
-                parser = null;
             }
             catch (Exception ex)
             {
@@ -358,6 +364,9 @@ namespace B1_RateDLL
             }
             finally
             {
+                if (parser != null)
+                    parser.Close();
+                parser = null;
                 if (withRollback)
                     CurrentRunLog +=("all updates are rolled back since it is a test mode \r\n");
             }
@@ -471,7 +480,7 @@ namespace B1_RateDLL
                         {
                             double ilsfactor = 1.0;
                             double IlsInLocal = ilsfactor / Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == LocalCurrency).Select(CurData => CurData.Element("RATE"))));
-                            SourceRate = IlsInLocal / Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == LocalCurrency).Select(CurData => CurData.Element("UNIT"))));
+                            SourceRate = IlsInLocal * Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == LocalCurrency).Select(CurData => CurData.Element("UNIT"))));
                             CrossRateSet = true;
                         }
                         else if (LocalIsIsrael && IsTargetInIsrael)
@@ -645,7 +654,7 @@ namespace B1_RateDLL
                 reqFileName = ConfigurationManager.AppSettings["ECB_Url"];
                 var xDoc = new XDocument();
                 xDoc = XDocument.Load(reqFileName);
-                double usdrate = Conversions.ToDouble(xDoc.Descendants(ecb + "Cube").Where(CurData => (string)CurData.Attribute("currency") == "USD").Select(CurData => CurData.Attribute("rate")).First().Value);
+                double usdrate = Conversions.ToDouble(xDoc.Descendants(ecb + "Cube").Where(CurData => (string)CurData.Attribute("currency") == "USD" && (string)CurData.Parent.Attribute("time") == gDate.ToString("yyyy-MM-dd")).Select(CurData => (string)CurData.Attribute("rate")).FirstOrDefault());
                 if (usdrate != 0)
                 {
                     XDoc = xDoc;
