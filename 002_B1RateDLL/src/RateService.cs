@@ -648,12 +648,12 @@ namespace B1_RateDLL
             }
 
             DateTime gDate = RhDate;
+            reqFileName = ConfigurationManager.AppSettings["ECB_Url"];
+            var xDoc = new XDocument();
+            xDoc = XDocument.Load(reqFileName);
             for (int k = 0, loopTo = Conversions.ToInteger(6); k <= loopTo; k++)
             {
                 gDate = RhDate.AddDays(k * -1);
-                reqFileName = ConfigurationManager.AppSettings["ECB_Url"];
-                var xDoc = new XDocument();
-                xDoc = XDocument.Load(reqFileName);
                 double usdrate = Conversions.ToDouble(xDoc.Descendants(ecb + "Cube").Where(CurData => (string)CurData.Attribute("currency") == "USD" && (string)CurData.Parent.Attribute("time") == gDate.ToString("yyyy-MM-dd")).Select(CurData => (string)CurData.Attribute("rate")).FirstOrDefault());
                 if (usdrate != 0)
                 {
