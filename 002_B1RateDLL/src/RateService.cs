@@ -10,7 +10,6 @@ using System.IO;
 using System.Linq;
 using System.Reflection;
 using System.Runtime.InteropServices;
-using System.Runtime.CompilerServices;
 using System.Xml.Linq;
 
 namespace B1_RateDLL
@@ -23,7 +22,7 @@ namespace B1_RateDLL
         private static string CurrentRunLog;
         private static string[] _EcbCurrencies;
         private static string[] _boiCurrencies;
-        private static XNamespace ecb = (XNamespace)System.Configuration.ConfigurationManager.AppSettings["ecbNS"];
+        private static XNamespace ecb = System.Configuration.ConfigurationManager.AppSettings["ecbNS"];
         public static ArrayList _SuppurtedCurencies = new ArrayList();
 
         public static string UIlog
@@ -129,10 +128,7 @@ namespace B1_RateDLL
                 }
                 catch (Exception ex)
                 {
-                    ProjectData.SetProjectError(ex);
-                    Exception exception = ex;
-                    Logger.Write(exception.Message);
-                    ProjectData.ClearProjectError();
+                    Logger.Write(ex.Message);
                 }
                 finally
                 {
@@ -195,7 +191,7 @@ namespace B1_RateDLL
                         continue;
                     if (CurLine == 1)
                     {
-                        if (Operators.CompareString(CurValue[0].ToUpper(), "CompanyDB".ToUpper(), false) != 0)
+                        if (CurValue[0].ToUpper() != "CompanyDB".ToUpper())
                         {
                             Logger.Write("Invalid connection File");
                             return;
@@ -219,13 +215,13 @@ namespace B1_RateDLL
                                     continue;
                                 }
                                 var colUpper = col.ToUpper();
-                                if (Operators.CompareString(colUpper, "Password".ToUpper(), false) == 0 | Operators.CompareString(colUpper, "DbPassword".ToUpper(), false) == 0)
+                                if (colUpper == "Password".ToUpper() | colUpper == "DbPassword".ToUpper())
                                 {
                                     value = Simple3Des.Decrypt(CurValue[colCount], "<encryption-key>");
                                 }
-                                else if (Operators.CompareString(colUpper, "UseTrusted".ToUpper(), false) == 0)
+                                else if (colUpper == "UseTrusted".ToUpper())
                                 {
-                                    var isTrusted = Operators.CompareString(value.ToUpper(), "true".ToUpper(), false) == 0;
+                                    var isTrusted = value.ToUpper() == "true".ToUpper();
                                     Cmp.UseTrusted = isTrusted;
                                     if (isTrusted)
                                     {
@@ -236,14 +232,14 @@ namespace B1_RateDLL
                                     continue;
 
                                 }
-                                else if (Operators.CompareString(colUpper, "DbServerType".ToUpper(), false) == 0)
+                                else if (colUpper == "DbServerType".ToUpper())
                                 {
                                     var dsType = (SAPbobsCOM.BoDataServerTypes)Conversions.ToInteger(value);
                                     Versioned.CallByName(Cmp, col, CallType.Let, new object[] { dsType });
                                     colCount += 1;
                                     continue;
                                 }
-                                else if (Operators.CompareString(colUpper, "Server".ToUpper(), false) == 0)
+                                else if (colUpper == "Server".ToUpper())
                                 {
                                     string Err = "";
                                     if (!Licensed)
@@ -306,9 +302,6 @@ namespace B1_RateDLL
 
                                 }
 
-                                var localBankDoc = default(XDocument);
-                                localBankDoc = (XDocument)BankFilesHash[LocalCurrency];
-
                                 var Direct = Cmp.GetCompanyService().GetAdminInfo().DirectIndirectRate;
                                 if (Cmp.DbServerType == SAPbobsCOM.BoDataServerTypes.dst_HANADB)
                                 {
@@ -323,10 +316,10 @@ namespace B1_RateDLL
                                 while (!RS.EoF)
                                 {
                                     if (string.IsNullOrEmpty(Conversions.ToString(RS.Fields.Item(0).Value)))
-                                        Logger.Write(Conversions.ToString(Operators.ConcatenateObject(Cmp.CompanyName + " Please define ISO Currency Code for ", RS.Fields.Item(1).Value)));
+                                        Logger.Write(Cmp.CompanyName + " Please define ISO Currency Code for " + RS.Fields.Item(1).Value);
                                     else
                                     {
-                                        CurCurrency.Add(Operators.ConcatenateObject(Conversions.ToString(curCounter) + "_", RS.Fields.Item(0).Value), RS.Fields.Item(1).Value);
+                                        CurCurrency.Add(curCounter + "_" + RS.Fields.Item(0).Value, RS.Fields.Item(1).Value);
                                     }
                                     RS.MoveNext();
                                     curCounter += 1;
@@ -380,16 +373,16 @@ namespace B1_RateDLL
                 var targetCurrencies = new Hashtable();
                 foreach (string targetCurr in SuppurtedCurencies)
                     {
-                        if (Operators.ConditionalCompareObjectNotEqual(curr, targetCurr, false))
+                        if (curr != targetCurr)
                         {
                             int curCounter = 0;
-                            targetCurrencies.Add(Operators.ConcatenateObject(Conversions.ToString(curCounter) + "_", targetCurr), targetCurr);
+                            targetCurrencies.Add(curCounter + "_" + targetCurr, targetCurr);
                             curCounter += 1;
                          }
                     
                 }
 
-                UpdateRates(null, Conversions.ToString(curr), BankFilesHash, targetCurrencies, DateAndTime.Now, SAPbobsCOM.BoYesNoEnum.tYES);
+                UpdateRates(null, curr, BankFilesHash, targetCurrencies, DateAndTime.Now, SAPbobsCOM.BoYesNoEnum.tYES);
             }
         }
         public void Main()
@@ -452,34 +445,31 @@ namespace B1_RateDLL
                     string CurrSourceFile = "";
                     bool CrossRateSet = false;
 
-                    if (Operators.CompareString(LocalCurrency, "ILS", false) == 0 & IsTargetInIsrael)
+                    if (LocalCurrency == "ILS" & IsTargetInIsrael)
                     {
                         double tarCurr = Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == targetCurrency).Select(CurData => CurData.Element("RATE"))));
                         double tarUnit = Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == targetCurrency).Select(CurData => CurData.Element("UNIT"))));
                         SourceRate = tarCurr / tarUnit;
                     }
-                    else if (Operators.CompareString(LocalCurrency, "EUR", false) == 0 & IsTargetInEcb)
+                    else if (LocalCurrency == "EUR" & IsTargetInEcb)
                     {
-                        double ecbfactor = 1.0;
-                        SourceRate = ecbfactor / Conversions.ToDouble(targetBankDoc.Descendants(ecb + "Cube").Where(CurData => (string)CurData.Attribute("currency") == targetCurrency).Select(CurData => CurData.Attribute("rate")).First().Value);
+                        SourceRate = 1.0 / Conversions.ToDouble(targetBankDoc.Descendants(ecb + "Cube").Where(CurData => (string)CurData.Attribute("currency") == targetCurrency).Select(CurData => CurData.Attribute("rate")).First().Value);
                     }
                     else
                     {
                         if (LocalIsEcb && IsTargetInEcb)
                         {
-                            double eurfactor = 1.0;
-                            LocalCurrencyRate = eurfactor / Conversions.ToDouble(targetBankDoc.Descendants(ecb + "Cube").Where(CurData => (string)CurData.Attribute("currency") == LocalCurrency).Select(CurData => CurData.Attribute("rate")).First().Value);
+                            LocalCurrencyRate = 1.0 / Conversions.ToDouble(targetBankDoc.Descendants(ecb + "Cube").Where(CurData => (string)CurData.Attribute("currency") == LocalCurrency).Select(CurData => CurData.Attribute("rate")).First().Value);
                             SourceFileFormat = "ECB";
                         }
-                        else if (LocalIsEcb && !IsTargetInEcb && Operators.CompareString(targetCurrency.ToUpperInvariant(), "EUR", false) == 0)
+                        else if (LocalIsEcb && !IsTargetInEcb && targetCurrency.ToUpperInvariant() == "EUR")
                         {
                             SourceRate = Conversions.ToDouble(targetBankDoc.Descendants(ecb + "Cube").Where(CurData => (string)CurData.Attribute("currency") == LocalCurrency).Select(CurData => CurData.Attribute("rate")).First().Value);
                             CrossRateSet = true;
                         }
-                        else if (LocalIsIsrael && !IsTargetInIsrael && Operators.CompareString(targetCurrency.ToUpperInvariant(), "ILS", false) == 0)
+                        else if (LocalIsIsrael && !IsTargetInIsrael && targetCurrency.ToUpperInvariant() == "ILS")
                         {
-                            double ilsfactor = 1.0;
-                            double IlsInLocal = ilsfactor / Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == LocalCurrency).Select(CurData => CurData.Element("RATE"))));
+                            double IlsInLocal = 1.0 / Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == LocalCurrency).Select(CurData => CurData.Element("RATE"))));
                             SourceRate = IlsInLocal * Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == LocalCurrency).Select(CurData => CurData.Element("UNIT"))));
                             CrossRateSet = true;
                         }
@@ -490,24 +480,22 @@ namespace B1_RateDLL
                             LocalCurrencyRate = localRate / localUnit;
                             SourceFileFormat = "BOI";
                         }
-                        else if (LocalIsIsrael && !IsTargetInIsrael && IsTargetInEcb && Operators.CompareString(targetCurrency.ToUpperInvariant(), "ILS", false) != 0)
+                        else if (LocalIsIsrael && !IsTargetInIsrael && IsTargetInEcb && targetCurrency.ToUpperInvariant() != "ILS")
                         {
-                            double ilsfactor = 1.0;
                             double localRate = Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == LocalCurrency).Select(CurData => CurData.Element("RATE"))));
-                            double ILSInLocal = ilsfactor / (localRate / Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == LocalCurrency).Select(CurData => CurData.Element("UNIT")))));
+                            double ILSInLocal = 1.0 / (localRate / Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == LocalCurrency).Select(CurData => CurData.Element("UNIT")))));
                             double BankEUR = Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == "EUR").Select(CurData => CurData.Element("RATE"))));
                             double EURcurrwRL = ILSInLocal * BankEUR;
                             double CurrwEUR = Conversions.ToDouble(targetBankDoc.Descendants(ecb + "Cube").Where(CurData => (string)CurData.Attribute("currency") == targetCurrency).Select(CurData => CurData.Attribute("rate")).First().Value);
                             SourceRate = EURcurrwRL / CurrwEUR;
                             CrossRateSet = true;
                         }
-                        else if (LocalIsEcb && !IsTargetInEcb && IsTargetInIsrael && Operators.CompareString(targetCurrency.ToUpperInvariant(), "EUR", false) != 0)
+                        else if (LocalIsEcb && !IsTargetInEcb && IsTargetInIsrael && targetCurrency.ToUpperInvariant() != "EUR")
                         {
                             double reverse2EurRate = Conversions.ToDouble(targetBankDoc.Descendants(ecb + "Cube").Where(CurData => (string)CurData.Attribute("currency") == LocalCurrency).Select(CurData => CurData.Attribute("rate")).First().Value);
                             double israelto2Eur = Conversions.ToDouble(targetBankDoc.Descendants(ecb + "Cube").Where(CurData => (string)CurData.Attribute("currency") == "ILS").Select(CurData => CurData.Attribute("rate")).First().Value);
-                            double IlsinLocalCurRate = 1.0;
                             double IsInLocalCurRate = Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == targetCurrency).Select(CurData => CurData.Element("RATE"))));
-                            double IlsInTarget = IlsinLocalCurRate / (IsInLocalCurRate / Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == targetCurrency).Select(CurData => CurData.Element("UNIT")))));
+                            double IlsInTarget = 1.0 / (IsInLocalCurRate / Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == targetCurrency).Select(CurData => CurData.Element("UNIT")))));
                             SourceRate = 1 / (israelto2Eur * IlsInTarget / reverse2EurRate);
                             CrossRateSet = true;
                         }
@@ -516,14 +504,13 @@ namespace B1_RateDLL
                         {
                             if (LocalCurrencyRate == 0)
                                 throw new Exception("Could not deduct LC rate in refernce to " + LocalCurrency);
-                            if (Operators.CompareString(targetCurrency, LocalCurrency, false) == 0)
+                            if (targetCurrency == LocalCurrency)
                                 SourceRate = 1 / LocalCurrencyRate;
                             else
                             {
                                 if (LocalIsEcb & IsTargetInEcb)
                                 {
-                                    double eurfactor = 1.0;
-                                    SourceRate = eurfactor / Conversions.ToDouble(targetBankDoc.Descendants(ecb + "Cube").Where(CurData => (string)CurData.Attribute("currency") == targetCurrency).Select(CurData => CurData.Attribute("rate")).First().Value);
+                                    SourceRate = 1.0 / Conversions.ToDouble(targetBankDoc.Descendants(ecb + "Cube").Where(CurData => (string)CurData.Attribute("currency") == targetCurrency).Select(CurData => CurData.Attribute("rate")).First().Value);
                                     CurrSourceFile = "ECB";
                                 }
                                 else if (LocalIsIsrael & IsTargetInIsrael)
@@ -532,7 +519,7 @@ namespace B1_RateDLL
                                     SourceRate = targetRate / Conversions.ToDouble(FirstValue(localBankDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == targetCurrency).Select(CurData => CurData.Element("UNIT"))));
                                     CurrSourceFile = "BOI";
                                 }
-                                if (Operators.CompareString(SourceFileFormat, CurrSourceFile, false) != 0)
+                                if (SourceFileFormat != CurrSourceFile)
                                 {
                                     throw new Exception("LC rate source is diffrent from currency rate source ");
                                 }
@@ -552,7 +539,7 @@ namespace B1_RateDLL
                         continue;
                     }
 
-                    Debug.WriteLine(Operators.ConcatenateObject(Operators.ConcatenateObject(Operators.ConcatenateObject(Operators.ConcatenateObject(SboCurr[counterCurr], " to "), LocalCurrency.ToUpperInvariant()), " "), SourceRate));
+                    Debug.WriteLine(SboCurr[counterCurr] + " to " + LocalCurrency.ToUpperInvariant() + " " + SourceRate);
                     if (Cmp != null)
                         SetCurrencyRate(Cmp, Conversions.ToString(SboCurr[counterCurr]), dt, SourceRate, Direct);
                 }
@@ -588,17 +575,16 @@ namespace B1_RateDLL
 
             return default;
         }
-        private static XDocument GetBankIsraelFile([Optional, DateTimeConstant(0L)]
-                                       DateTime RefDate)
+        private static XDocument GetBankIsraelFile(DateTime RefDate = default)
         {
             XDocument XDoc = null;
             string reqFileName = null;
-            for (int i = 1, loopTo = Conversions.ToInteger(3); i <= loopTo; i++)
+            for (int i = 1; i <= 3; i++)
             {
                 try
                 {
                     DateTime RhDate;
-                    if (DateTime.Compare(RefDate, DateTime.MinValue) == 0)
+                    if (RefDate == DateTime.MinValue)
                         RhDate = DateTime.Today;
                     else
                     {
@@ -606,13 +592,12 @@ namespace B1_RateDLL
                     }
 
                     DateTime gDate = RhDate;
-                    for (int k = 0, loopTo1 = Conversions.ToInteger(6); k <= loopTo1; k++)
+                    for (int k = 0; k <= 6; k++)
                     {
                         gDate = RhDate.AddDays(k * -1);
                         reqFileName = ConfigurationManager.AppSettings["BOI_Url"] + "?rdate=" + DateToStr(ref gDate);
                         Logger.Write(reqFileName);
-                        var xDoc = new XDocument();
-                        xDoc = XDocument.Load(reqFileName);
+                        var xDoc = XDocument.Load(reqFileName);
                         double usdrate = Conversions.ToDouble(FirstValue(xDoc.Descendants(XName.Get("CURRENCY")).Where(CurData => (string)CurData.Element("CURRENCYCODE") == "USD").Select(CurData => CurData.Element("RATE"))));
                         if (usdrate != 0)
                         {
@@ -634,13 +619,12 @@ namespace B1_RateDLL
 
             return XDoc;
         }
-        private static XDocument GetEcbFile([Optional, DateTimeConstant(0L)]
-                                    DateTime RefDate)
+        private static XDocument GetEcbFile(DateTime RefDate = default)
         {
             XDocument XDoc = null;
             string reqFileName;
             DateTime RhDate;
-            if (DateTime.Compare(RefDate, DateTime.MinValue) == 0)
+            if (RefDate == DateTime.MinValue)
                 RhDate = DateTime.Today;
             else
             {
@@ -649,9 +633,8 @@ namespace B1_RateDLL
 
             DateTime gDate = RhDate;
             reqFileName = ConfigurationManager.AppSettings["ECB_Url"];
-            var xDoc = new XDocument();
-            xDoc = XDocument.Load(reqFileName);
-            for (int k = 0, loopTo = Conversions.ToInteger(6); k <= loopTo; k++)
+            var xDoc = XDocument.Load(reqFileName);
+            for (int k = 0; k <= 6; k++)
             {
                 gDate = RhDate.AddDays(k * -1);
                 double usdrate = Conversions.ToDouble(xDoc.Descendants(ecb + "Cube").Where(CurData => (string)CurData.Attribute("currency") == "USD" && (string)CurData.Parent.Attribute("time") == gDate.ToString("yyyy-MM-dd")).Select(CurData => (string)CurData.Attribute("rate")).FirstOrDefault());
