@@ -31,7 +31,7 @@ Public Class FrmConnect
         For Each itm As String In System.Enum.GetNames(GetType(SAPbobsCOM.BoDataServerTypes))
 
 
-            If System.Enum.Parse(GetType(SAPbobsCOM.BoDataServerTypes), itm) > 3 And
+            If System.Enum.Parse(GetType(SAPbobsCOM.BoDataServerTypes), itm) > SAPbobsCOM.BoDataServerTypes.dst_SYBASE And
                 (System.Enum.Parse(GetType(SAPbobsCOM.BoDataServerTypes), itm) <> SAPbobsCOM.BoDataServerTypes.dst_MAXDB) Then
                 CmbServerType.Items.Add(itm.Replace("dst_", ""))
             End If
@@ -47,17 +47,15 @@ Public Class FrmConnect
 
 
     Private Sub LoadExistingSettings()
-        Dim Licfile As String = My.Application.Info.DirectoryPath & "\Connections.csv"
+        Dim connectionsFile As String = My.Application.Info.DirectoryPath & "\Connections.csv"
         Dim licfileTxt As String
 
-        If File.Exists(Licfile) Then
-            Dim parser As New FileIO.TextFieldParser(Licfile, System.Text.Encoding.GetEncoding(1255))
+        If File.Exists(connectionsFile) Then
+            Dim parser As New FileIO.TextFieldParser(connectionsFile, System.Text.Encoding.GetEncoding(1255))
             parser.TextFieldType = FileIO.FieldType.Delimited
             parser.SetDelimiters(",")
             Dim currentRow As String()
             Dim lineCounter As Integer = 1
-            Dim tmp As New ArrayList
-            Dim i As Integer = 0
             While Not parser.EndOfData
                 currentRow = parser.ReadFields
                 If currentRow.Count = 0 Then Continue While
@@ -96,7 +94,7 @@ Public Class FrmConnect
 
         Else ' file not found create one With headers
             Try
-                Dim sw As New StreamWriter(Licfile, False, System.Text.Encoding.GetEncoding(1255))
+                Dim sw As New StreamWriter(connectionsFile, False, System.Text.Encoding.GetEncoding(1255))
 
                 sw.WriteLine("CompanyDb,Server,UseTrusted,DbUserName,DbPassword,DbServerType,UserName,Password")
                 sw.Close()
@@ -128,13 +126,13 @@ Public Class FrmConnect
             Using ts As New TaskService
                 Dim myTask = ts.GetTask("\B1+ Rate update Task")
                 If myTask IsNot Nothing Then
-                    Dim ts1 As TimeSpan = myTask.Definition.Triggers(0).Repetition.Interval
-                    If ts1.TotalHours >= 1 AndAlso ts1.Minutes = 0 Then
+                    Dim interval As TimeSpan = myTask.Definition.Triggers(0).Repetition.Interval
+                    If interval.TotalHours >= 1 AndAlso interval.Minutes = 0 Then
                         cbUOMts.SelectedItem = "Hours"
-                        txtTimeSpan.Text = ts1.TotalHours
-                    ElseIf ts1.TotalMinutes > 0 Then
+                        txtTimeSpan.Text = interval.TotalHours
+                    ElseIf interval.TotalMinutes > 0 Then
                         cbUOMts.SelectedItem = "Minutes"
-                        txtTimeSpan.Text = ts1.TotalMinutes
+                        txtTimeSpan.Text = interval.TotalMinutes
                     End If
                     dtpTask.Value = myTask.Definition.Triggers(0).StartBoundary
                 End If
@@ -268,7 +266,7 @@ Public Class FrmConnect
             tsprg.Value = 0
             ts1.Text = "conecting to companies..."
 
-            tsprg.Maximum = CInt(dgvCmps.Rows.Count)
+            tsprg.Maximum = dgvCmps.Rows.Count
             Dim Err As String
 
             For i As Integer = 0 To dgvCmps.Rows.Count - 1
@@ -400,7 +398,7 @@ Public Class FrmConnect
     End Sub
 
 
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles BtnFill.Click
+    Private Sub BtnFill_Click(sender As Object, e As EventArgs) Handles BtnFill.Click
         If dgvCmps.Rows.Count = 0 Then
             MsgBox("no companies have been presented,please press on Show companies list button first ", vbCritical)
             Exit Sub
@@ -458,7 +456,7 @@ Public Class FrmConnect
             Me.Cursor = Cursors.WaitCursor
             RateService.ExecuteMultiBanks(True)
 
-            Dim uilogfrm As DialogResult = New DialogResult
+            Dim uilogfrm As FrmUiLog = New FrmUiLog
             uilogfrm.Text = RateService.UIlog
 
             Me.Cursor = Cursors.Default
@@ -474,7 +472,7 @@ Public Class FrmConnect
     End Sub
 
 
-    Private Sub Button1_Click_2(sender As Object, e As EventArgs) Handles btnCreateScedTask.Click
+    Private Sub btnCreateScedTask_Click(sender As Object, e As EventArgs) Handles btnCreateScedTask.Click
         Dim licenseVerCounter As Integer = ValidLicenses(False)
         If licenseVerCounter = 0 Then Exit Sub
 
@@ -534,8 +532,8 @@ Public Class FrmConnect
                 Dim sTime As String = dt.ToString("HH:mm")
 
                 Dim classicArgs = "/" & TaskArgs & " /TN ""B1+ Rate update Task"" /SC " & uom & " /mo " & txtTimeSpan.Text & " /TR ""\""" & locB1RateCmd & "\"""" /RU " & QuoteArg(frmLogin.UserName) & " /RP " & QuoteArg(frmLogin.Pwd) & " /ST " & sTime & " /RL HIGHEST"
-                Dim retuls As Boolean = CmdLineScedTask(classicArgs, errors)
-                If retuls Then
+                Dim result As Boolean = CmdLineScedTask(classicArgs, errors)
+                If result Then
                     MsgBox("Task created successfully, your setting are now ok" & vbNewLine & "you have finished the installation process and you can now close this form", vbInformation)
 
                     Using ts As New TaskService

@@ -52,7 +52,7 @@ Public Class FrmConnectTests
             AddHandler timer.Tick,
                 Sub()
                     For Each box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f IsNot Frm).ToList()
-                        Dim log = TryCast(box, DialogResult)
+                        Dim log = TryCast(box, FrmUiLog)
                         Dim text = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                         messages.Add(If(log IsNot Nothing, log.txtLog.Text, If(text Is Nothing, box.Text, CStr(text.GetValue(box)))))
                         box.DialogResult = System.Windows.Forms.DialogResult.No

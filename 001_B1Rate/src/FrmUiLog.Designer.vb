@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class DialogResult
+Partial Class FrmUiLog
     Inherits System.Windows.Forms.Form
 
     <System.Diagnostics.DebuggerStepThrough()> _
@@ -29,14 +29,14 @@ Partial Class DialogResult
         Me.btnClose.Size = New System.Drawing.Size(75, 23)
         Me.btnClose.Text = "Close"
         '
-        'DialogResult
+        'FrmUiLog
         '
         Me.AcceptButton = Me.btnClose
         Me.CancelButton = Me.btnClose
         Me.ClientSize = New System.Drawing.Size(584, 357)
         Me.Controls.Add(Me.txtLog)
         Me.Controls.Add(Me.btnClose)
-        Me.Name = "DialogResult"
+        Me.Name = "FrmUiLog"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.ResumeLayout(False)
         Me.PerformLayout()

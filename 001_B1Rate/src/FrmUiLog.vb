@@ -1,7 +1,7 @@
-Public Class DialogResult
+Public Class FrmUiLog
     'Shows the log of a test run, given through Text.
 
-    Private Sub DialogResult_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FrmUiLog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         txtLog.Text = Me.Text
         Me.Text = "Test rate update log"
     End Sub
