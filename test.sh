@@ -9,4 +9,4 @@ trap 'kill $server 2>/dev/null || true' EXIT
 for i in $(seq 50); do (exec 3<>/dev/tcp/127.0.0.1/18080) 2>/dev/null && break; sleep 0.2; done
 export MONO_IOMAP=all
 xvfb-run -a mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
-  002_B1RateDLL/tests/bin/Debug/net48/B1RateDLL.Tests.dll 001_B1Rate/tests/bin/Debug/net48/B1Rate.Tests.dll -noshadow
+  B1RateDLL/tests/bin/Debug/net48/B1RateDLL.Tests.dll B1Rate/tests/bin/Debug/net48/B1Rate.Tests.dll -noshadow
